@@ -1,5 +1,5 @@
 Public Class Form3
-    Declare Function PlaySound Lib "winmm.dll" Alias "PlaySoundA" (ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
+    Declare Function PlaySound Lib "winmm.dll" Alias "PlaySoundA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
     Const SND_ASYNC = 1
     ''' <summary>
     ''' Holds the settings in file order: 0 max, 1 min, 2 digit count, 3 winners, 4 suffix, 5
@@ -13,6 +13,7 @@ Public Class Form3
     Dim hitlots(1100) As String
     Dim cntA As Integer
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Randomize()
         On Error GoTo Err
         Dim fNum As Integer
         Dim sFile As String
