@@ -108,8 +108,10 @@ Err:
         Next
         FileClose(fNum)
         Me.Close()
+        Exit Sub
 Err:
-        Resume Next
+        FileClose(fNum)
+        MsgBox("「抽選結果.csv」に保存できませんでした。" & vbCrLf & Err.Description)
     End Sub
 
     Private Sub makeLots(ByVal aMax As String, ByVal bMin As String, ByVal cLen As String, ByRef sString As String)

@@ -86,6 +86,32 @@ Public Class Form3Tests
     End Sub
 
     <Fact>
+    Public Sub SaveThatCannotWriteSaysSoAndKeepsTheWinners()
+        Dim form = Open("100", "1", "3", "7", "番", "")
+        Click(form, "Button1")
+        Dim drawn = Winners(form)
+        Dim messages As New List(Of String)
+        ' The message box is modal: a timer on the same thread reads and closes it.
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
+                                        messages.Add(String.Join(" ", box.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                        box.Close()
+                                    Next
+                                End Sub
+        Using File.Open("抽選結果.csv", FileMode.Create, FileAccess.Write, FileShare.None)
+            Click(form, "Button2")
+        End Using
+        closer.Dispose()
+        Assert.False(form.IsDisposed)
+        Assert.Contains(messages, Function(m) m.Contains("抽選結果.csv"))
+        Assert.Equal(drawn, Winners(form))
+        Click(form, "Button2")
+        Assert.True(form.IsDisposed)
+        Assert.Equal(4, File.ReadAllLines("抽選結果.csv").Length)
+    End Sub
+
+    <Fact>
     Public Sub BackClosesWithoutSaving()
         Dim form = Open("100", "1", "3", "12", "番", "")
         Click(form, "Button1")
