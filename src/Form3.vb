@@ -148,7 +148,7 @@ Err:
         If txt(5) <> "" And CInt(9 * Rnd()) <= Val(txt(5)) Then
             Dim j As String
             j = sString
-            makelots2(j)
+            varyLots(j)
             ' A variant outside the range is dropped and the plain draw is kept.
             If Val(j) >= bMin And Val(j) <= aMax Then
                 sString = j
@@ -160,7 +160,7 @@ Err:
     ''' Keeps digits up to the first non-zero digit d, appends a random k, then shifts k by |k - d|
     ''' per digit. If d is last or absent, the input comes back unchanged.
     ''' </summary>
-    Private Sub makelots2(ByRef sString As String)
+    Private Sub varyLots(ByRef sString As String)
         Dim i, j, k As Integer
         Dim sChar As String
         sChar = ""
