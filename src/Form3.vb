@@ -23,7 +23,6 @@ Public Class Form3
         sFile = "usefile\drawing lots.txt"
         sBuf = ""
         FileOpen(fNum, sFile, OpenMode.Input) 'エラー時対策
-1:      'エラー時対策
         i = 0
         Do Until EOF(fNum) 'エラー時対策
             Input(fNum, sBuf)
